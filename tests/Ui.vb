@@ -4,7 +4,7 @@ Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' Runs a test on its own STA thread in a new empty current folder, with the main form as the
+''' Runs a test on the UI thread in a new empty current folder, with the main form as the
 ''' program's default instance, and answers every dialog that opens meanwhile.
 ''' </summary>
 Friend Class Ui
@@ -17,30 +17,51 @@ Friend Class Ui
     ''' <summary>Run once for each other modal form, after it has shown.</summary>
     Public OnForm As Action(Of Form)
     Private ReadOnly Seen As New List(Of Form)
+    Private Failure As Exception
     Private WithEvents Clock As New Windows.Forms.Timer With {.Interval = 20}
 
-    Public Shared Sub Run(ByVal body As Action(Of Ui))
-        Dim failure As Exception = Nothing
+    ''' <summary>
+    ''' All tests share one UI thread, as the program has one: the framework posts every
+    ''' BackgroundWorker event to the first thread that showed a form.
+    ''' </summary>
+    Private Shared ReadOnly Jobs As New Concurrent.BlockingCollection(Of Action)
+
+    Shared Sub New()
         Dim worker As New Thread(Sub()
-                                     Dim ui As New Ui()
-                                     Try
-                                         Directory.CreateDirectory(ui.Folder)
-                                         Environment.CurrentDirectory = ui.Folder
-                                         ui.Clock.Start()
-                                         body(ui)
-                                     Catch ex As Exception
-                                         failure = ex
-                                     Finally
-                                         ui.Clock.Stop()
-                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                             f.Dispose()
-                                         Next
-                                     End Try
+                                     For Each job As Action In Jobs.GetConsumingEnumerable()
+                                         job()
+                                     Next
                                  End Sub)
         worker.SetApartmentState(ApartmentState.STA)
         worker.IsBackground = True
         worker.Start()
-        Assert.True(worker.Join(120000), "the test hung")
+    End Sub
+
+    Public Shared Sub Run(ByVal body As Action(Of Ui))
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEventSlim()
+        Jobs.Add(Sub()
+                     Dim ui As New Ui()
+                     Try
+                         Directory.CreateDirectory(ui.Folder)
+                         Environment.CurrentDirectory = ui.Folder
+                         Global.ZipExtensionSelect.My.MyProject.Forms.ZipExtensionSelect = Nothing
+                         ui.Clock.Start()
+                         body(ui)
+                         failure = ui.Failure
+                         Environment.CurrentDirectory = Path.GetTempPath()
+                         Directory.Delete(ui.Folder, True)
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         ui.Clock.Stop()
+                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                             f.Dispose()
+                         Next
+                         done.Set()
+                     End Try
+                 End Sub)
+        Assert.True(done.Wait(60000), "the test hung")
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
@@ -57,7 +78,7 @@ Friend Class Ui
     End Sub
 
     Public Sub WaitUntil(ByVal done As Func(Of Boolean))
-        Dim limit As DateTime = DateTime.Now.AddSeconds(60)
+        Dim limit As DateTime = DateTime.Now.AddSeconds(30)
         While Not done()
             Assert.True(DateTime.Now < limit, "timed out")
             Application.DoEvents()
@@ -98,7 +119,14 @@ Friend Class Ui
             ElseIf f.Modal Then
                 Seen.Add(f)
                 ' Posted, so that the dialogs this opens are answered by later ticks.
-                f.BeginInvoke(Sub() OnForm(f))
+                f.BeginInvoke(Sub()
+                                  Try
+                                      OnForm(f)
+                                  Catch ex As Exception
+                                      Failure = ex
+                                      f.Dispose()
+                                  End Try
+                              End Sub)
             End If
         Next
     End Sub
