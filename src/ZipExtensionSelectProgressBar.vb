@@ -147,8 +147,8 @@ Public Class ZipExtensionSelectProgressBar
     End Sub
     ''' <summary>
     ''' Unpacks one archive into a fresh temp folder, copies the selected files out and deletes the
-    ''' folder. Any error jumps to ErrSub, which only records ErrException and Err.Number for DoWork
-    ''' to log; the remaining steps are not run.
+    ''' folder. Any error jumps to ErrSub, which records ErrException and Err.Number for DoWork to
+    ''' log, closes the streams and deletes the temp folder; the remaining steps are not run.
     ''' </summary>
     Public Sub PerformDecompress()
         On Error GoTo ErrSub
@@ -185,6 +185,7 @@ Public Class ZipExtensionSelectProgressBar
             decimal_i += 1
         End While
         ArchiveExtractTempDir = ArchiveExtractTempDir & decimal_i
+        Directory.CreateDirectory(ArchiveExtractTempDir)
 
         fis = New java.io.FileInputStream(TempFile)
         archive = New ZipInputStream(fis)
@@ -345,6 +346,12 @@ ErrSub:
         ErrException = 1
         ErrExceptionNumber = Err.Number
         On Error GoTo 0
+        If Not archiveEntryStream Is Nothing Then archiveEntryStream.close()
+        If Not archive Is Nothing Then archive.close()
+        If Not fis Is Nothing Then fis.close()
+        If Directory.Exists(ArchiveExtractTempDir) Then
+            Directory.Delete(ArchiveExtractTempDir, True)
+        End If
     End Sub
     ''' <summary>
     ''' The separator is appended so that a sibling such as ZipExtensionSelect01 does not count as

@@ -35,10 +35,16 @@ Public Class ProgressBarTests
                    Dim good As String = Path.Combine(ui.Folder, "good.zip")
                    Dim bad As String = Path.Combine(ui.Folder, "bad.zip")
                    Dim missing As String = Path.Combine(ui.Folder, "missing.zip")
+                   Dim damaged As String = Path.Combine(ui.Folder, "damaged.zip")
                    Ui.MakeZip(good, "a.txt", "aaa", "sub/b.TXT", "b", "c.jpg", "c", "d.dat", "d", ".e.txt", "e", "../" & escape, "x")
                    File.WriteAllText(bad, "no zip")
+                   Ui.MakeZip(damaged, "f.txt", New String("f"c, 1000))
+                   Dim bytes As Byte() = File.ReadAllBytes(damaged)
+                   ' The first byte of f.txt's deflated data, after the 30-byte header, name and extra field.
+                   bytes(30 + bytes(26) + bytes(28)) = &HFF
+                   File.WriteAllBytes(damaged, bytes)
                    Dim tempFolders As String() = Directory.GetDirectories(Path.GetTempPath(), "ZipExtensionSelect*")
-                   Unpack(ui, out, {bad, missing, good},
+                   Unpack(ui, out, {bad, missing, damaged, good},
                           Sub(progress)
                               Assert.Equal("完了しました", progress.ToolStripStatusLabel1.Text)
                               Assert.True(progress.Button2.Visible)
@@ -50,7 +56,11 @@ Public Class ProgressBarTests
                    Dim log As String = ZipExtensionSelectProgressBar.decompresslogs
                    Assert.Contains("1個目：" & bad & "の解凍処理は★例外★を感知しました。パスワード付きでないか確認してください！", log)
                    Assert.Contains("2個目：" & missing & "の解凍処理は★例外（53）★を感知しました。", log)
-                   Assert.Contains("3個目：" & good & "の解凍処理を完了しました", log)
+                   Assert.Contains("3個目：" & damaged & "の解凍処理は★例外（57）★を感知しました。", log)
+                   Assert.Contains("4個目：" & good & "の解凍処理を完了しました", log)
+                   ' The zips that failed are no longer held open.
+                   File.Open(bad, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+                   File.Open(damaged, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
                End Sub)
     End Sub
 
