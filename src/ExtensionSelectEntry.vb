@@ -41,7 +41,7 @@ Public Class ExtensionSelectEntry
     ''' cancelled.
     ''' </summary>
     Private Sub ExtensionSelectEntry_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim EditForm As DialogResult
+        Dim SaveAnswer As DialogResult
         If EditFlag = 0 Then
             If TextBox1.Text <> ZipExtensionSelect.selectextension(1) Or
                 TextBox2.Text <> ZipExtensionSelect.selectextension(2) Or
@@ -53,9 +53,9 @@ Public Class ExtensionSelectEntry
                 TextBox8.Text <> ZipExtensionSelect.selectextension(8) Or
                 TextBox9.Text <> ZipExtensionSelect.selectextension(9) Or
                 TextBox10.Text <> ZipExtensionSelect.selectextension(10) Then
-                EditForm = MessageBox.Show("拡張子の変更を保存しますか？", "保存の確認", _
+                SaveAnswer = MessageBox.Show("拡張子の変更を保存しますか？", "保存の確認", _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
-                If EditForm = Windows.Forms.DialogResult.Yes Then
+                If SaveAnswer = Windows.Forms.DialogResult.Yes Then
                     ' EditFlag stays 0 here, because this save happens inside the closing event
                     ' itself.
                     SaveEntry()
