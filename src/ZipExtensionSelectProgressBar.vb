@@ -396,10 +396,10 @@ ErrSub:
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         If decompresslogs = "" Then
-            Dim wsh As Object, result As DialogResult
+            Dim wsh As Object
             ' The popup closes itself after one second.
             wsh = CreateObject("WScript.Shell")
-            result = wsh.Popup("ログがありません。", 1, "このメッセージは１秒後自動的に閉じます", 0)
+            wsh.Popup("ログがありません。", 1, "このメッセージは１秒後自動的に閉じます", 0)
         Else
             ' The name is relative, so the log goes to the current working directory and replaces
             ' any earlier log. "Unicode" writes UTF-16.
